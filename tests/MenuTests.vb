@@ -12,8 +12,7 @@ Public Class MenuTests
 
         Assert.Equal({"Are you sure you wish to abort the current Restart proccess at 10:30 PM?", "Abort acknowledged - Restart cancelled!"}, Answer(cancel, DialogResult.Yes))
         Assert.False(IO.File.Exists(File("time.ezi")))
-        Assert.Equal("No Proccess", f.CloseThisToolToolStripMenuItem.Text)
-        Assert.Equal("Type: N/A" + vbNewLine + "Time: N/A" + vbNewLine + "Permanent: N/A" + vbNewLine + "[Unregistered]", f.NotifyIcon1.BalloonTipText)
+        StatusTests.AssertStatus(f, "N/A", "N/A", "N/A", "No Proccess")
         Assert.Empty(Answer(cancel))
 
         Schedule("r", "p", 22, 30)
