@@ -56,9 +56,10 @@ Public Class DataFolder
         Return texts
     End Function
 
-    ''' <summary>Starts status.exe as its own process, as a user does.</summary>
+    ''' <summary>Starts status.exe as its own process, as the README does: through the copy of mono named status beside it.</summary>
     Public Shared Function StartProgram() As Process
-        Return Process.Start(New ProcessStartInfo("mono", """" + Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "status.exe") + """") With {.UseShellExecute = False})
+        Dim folder = AppDomain.CurrentDomain.BaseDirectory
+        Return Process.Start(New ProcessStartInfo(Path.Combine(folder, "status"), """" + Path.Combine(folder, "status.exe") + """") With {.UseShellExecute = False})
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
