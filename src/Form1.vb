@@ -20,7 +20,7 @@ Public Class Form1
     Dim registered As Boolean = False
     ''' <summary>
     ''' Set once the warning balloon has been shown, so the same match does not pop it again every
-    ''' tick. It is cleared when btttimer wraps.
+    ''' tick. It is cleared when btttimer wraps or the schedule is cancelled.
     ''' </summary>
     Dim done As Boolean = False
 
@@ -180,9 +180,10 @@ Public Class Form1
                         protype = "N/A"
                         protime = "N/A"
                         perm = "N/A"
-                        ' Resets the warning counter so the next tick writes the normal status
-                        ' text again.
+                        ' Resets the warning counter and flag so the next tick writes the normal
+                        ' status text again and a later schedule is warned of.
                         btttimer = 0
+                        done = False
                         NotifyIcon1.BalloonTipTitle = "Current Process"
                         If registered = True Then
                             NotifyIcon1.BalloonTipText = "Type: " + protype + vbNewLine + "Time: " + protime + vbNewLine + "Permanent: " + perm

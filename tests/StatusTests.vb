@@ -26,7 +26,7 @@ Public Class StatusTests
     End Sub
 
     <Fact>
-    Public Sub Warning_TwoMinutesAhead_HeldFiveTicks_OnlyWithAlerts()
+    Public Sub Warning_TwoMinutesAhead_HeldFiveTicks_OnlyWithAlerts_AgainAfterCancel()
         If Now.Second >= 50 Then Threading.Thread.Sleep((61 - Now.Second) * 1000)
         Dim target = (Now.Hour * 60 + Now.Minute + 2) Mod 1440
         Schedule("h", "n", target \ 60, target Mod 60)
@@ -45,6 +45,13 @@ Public Class StatusTests
         Schedule("h", "n", (target \ 60 + 1) Mod 24, target Mod 60)
         Tick(f)
         Assert.Equal("Current Process", f.NotifyIcon1.BalloonTipTitle)
+
+        Schedule("h", "n", target \ 60, target Mod 60)
+        Tick(f)
+        Answer(Sub() f.CloseThisToolToolStripMenuItem.PerformClick(), DialogResult.Yes)
+        Schedule("h", "n", target \ 60, target Mod 60)
+        Tick(f)
+        Assert.Equal("Process Scheduled Soon", f.NotifyIcon1.BalloonTipTitle)
     End Sub
 
     <Fact>
