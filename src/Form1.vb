@@ -118,22 +118,22 @@ Public Class Form1
                 '------------------------------------------------------------
                 Dim protimel As String = ""
                 Dim am As String = ""
-                ' Hours 13-23 have 12 subtracted and minutes under 10 get a leading zero. For
-                ' example, hour 14 and minute 5 become "2:05 PM".
-                If Val(ListBox2.Items(3)) < 13 Then
+                ' Hours 12-23 are PM, hours 0 and 13-23 move by 12, and minutes under 10 get a
+                ' leading zero. For example, hour 14 and minute 5 become "2:05 PM".
+                If Val(ListBox2.Items(3)) < 12 Then
                     am = "AM"
                     If Val(ListBox2.Items(4)) < 10 Then
-                        protime = ListBox2.Items(3) & ":0" & ListBox2.Items(4) & " " & am
+                        protime = ((Val(ListBox2.Items(3)) + 11) Mod 12 + 1).ToString & ":0" & ListBox2.Items(4) & " " & am
                     Else
-                        protime = ListBox2.Items(3) & ":" & ListBox2.Items(4) & " " & am
+                        protime = ((Val(ListBox2.Items(3)) + 11) Mod 12 + 1).ToString & ":" & ListBox2.Items(4) & " " & am
 
                     End If
                 Else
                     am = "PM"
                     If Val(ListBox2.Items(4)) < 10 Then
-                        protime = (Val(ListBox2.Items(3)) - 12).ToString & ":0" & ListBox2.Items(4) & " " & am
+                        protime = ((Val(ListBox2.Items(3)) + 11) Mod 12 + 1).ToString & ":0" & ListBox2.Items(4) & " " & am
                     Else
-                        protime = (Val(ListBox2.Items(3)) - 12).ToString & ":" & ListBox2.Items(4) & " " & am
+                        protime = ((Val(ListBox2.Items(3)) + 11) Mod 12 + 1).ToString & ":" & ListBox2.Items(4) & " " & am
                     End If
                 End If
 
@@ -268,20 +268,20 @@ Public Class Form1
                 '------------------------------------------------------------
                 Dim protimel As String = ""
                 Dim am As String = ""
-                If Val(ListBox2.Items(3)) < 13 Then
+                If Val(ListBox2.Items(3)) < 12 Then
                     am = "AM"
                     If Val(ListBox2.Items(4)) < 10 Then
-                        protime = ListBox2.Items(3) & ":0" & ListBox2.Items(4) & " " & am
+                        protime = ((Val(ListBox2.Items(3)) + 11) Mod 12 + 1).ToString & ":0" & ListBox2.Items(4) & " " & am
                     Else
-                        protime = ListBox2.Items(3) & ":" & ListBox2.Items(4) & " " & am
+                        protime = ((Val(ListBox2.Items(3)) + 11) Mod 12 + 1).ToString & ":" & ListBox2.Items(4) & " " & am
 
                     End If
                 Else
                     am = "PM"
                     If Val(ListBox2.Items(4)) < 10 Then
-                        protime = (Val(ListBox2.Items(3)) - 12).ToString & ":0" & ListBox2.Items(4) & " " & am
+                        protime = ((Val(ListBox2.Items(3)) + 11) Mod 12 + 1).ToString & ":0" & ListBox2.Items(4) & " " & am
                     Else
-                        protime = (Val(ListBox2.Items(3)) - 12).ToString & ":" & ListBox2.Items(4) & " " & am
+                        protime = ((Val(ListBox2.Items(3)) + 11) Mod 12 + 1).ToString & ":" & ListBox2.Items(4) & " " & am
 
                     End If
                 End If
