@@ -26,10 +26,10 @@ Partial Class Form1
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
         Me.NotifyIcon1 = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.CloseThisToolToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.CancelToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SettingsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.CancelCurrentToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ExitToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.ListBox2 = New System.Windows.Forms.ListBox()
         Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
@@ -46,15 +46,15 @@ Partial Class Form1
         '
         'ContextMenuStrip1
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CloseThisToolToolStripMenuItem, Me.SettingsToolStripMenuItem, Me.HelpToolStripMenuItem, Me.CancelCurrentToolStripMenuItem})
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CancelToolStripMenuItem, Me.SettingsToolStripMenuItem, Me.HelpToolStripMenuItem, Me.ExitToolStripMenuItem})
         Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
         Me.ContextMenuStrip1.Size = New System.Drawing.Size(154, 92)
         '
-        'CloseThisToolToolStripMenuItem
+        'CancelToolStripMenuItem
         '
-        Me.CloseThisToolToolStripMenuItem.Name = "CloseThisToolToolStripMenuItem"
-        Me.CloseThisToolToolStripMenuItem.Size = New System.Drawing.Size(153, 22)
-        Me.CloseThisToolToolStripMenuItem.Text = "Cancel Current"
+        Me.CancelToolStripMenuItem.Name = "CancelToolStripMenuItem"
+        Me.CancelToolStripMenuItem.Size = New System.Drawing.Size(153, 22)
+        Me.CancelToolStripMenuItem.Text = "Cancel Current"
         '
         'SettingsToolStripMenuItem
         '
@@ -68,11 +68,11 @@ Partial Class Form1
         Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(153, 22)
         Me.HelpToolStripMenuItem.Text = "Help"
         '
-        'CancelCurrentToolStripMenuItem
+        'ExitToolStripMenuItem
         '
-        Me.CancelCurrentToolStripMenuItem.Name = "CancelCurrentToolStripMenuItem"
-        Me.CancelCurrentToolStripMenuItem.Size = New System.Drawing.Size(153, 22)
-        Me.CancelCurrentToolStripMenuItem.Text = "Exit"
+        Me.ExitToolStripMenuItem.Name = "ExitToolStripMenuItem"
+        Me.ExitToolStripMenuItem.Size = New System.Drawing.Size(153, 22)
+        Me.ExitToolStripMenuItem.Text = "Exit"
         '
         'Label1
         '
@@ -131,9 +131,9 @@ Partial Class Form1
     End Sub
     Friend WithEvents NotifyIcon1 As System.Windows.Forms.NotifyIcon
     Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents CloseThisToolToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CancelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents CancelCurrentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents ListBox2 As System.Windows.Forms.ListBox
     Friend WithEvents Timer1 As System.Windows.Forms.Timer

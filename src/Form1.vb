@@ -153,21 +153,21 @@ Public Class Form1
         End Try
 
         If protype = "N/A" Then
-            CloseThisToolToolStripMenuItem.Text = "No Proccess"
+            CancelToolStripMenuItem.Text = "No Proccess"
         Else
-            CloseThisToolToolStripMenuItem.Text = "Cancel " + protype
+            CancelToolStripMenuItem.Text = "Cancel " + protype
 
         End If
         Me.Visible = False
 
     End Sub
 
-    Private Sub CloseThisToolToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseThisToolToolStripMenuItem.Click
+    Private Sub CancelToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelToolStripMenuItem.Click
         Try
 
             ' This text is compared with the exact string set in Form1_Load and Timer1_Tick. All
             ' three must stay spelled the same.
-            If CloseThisToolToolStripMenuItem.Text <> "No Proccess" Then
+            If CancelToolStripMenuItem.Text <> "No Proccess" Then
                 DialogResult = MessageBox.Show("Are you sure you wish to abort the current " + protype + " proccess at " + protime + "?", "Confirm Cancellation", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 If DialogResult = System.Windows.Forms.DialogResult.Yes Then
                     Dim pt As Boolean = My.Computer.FileSystem.FileExists(path + "\ES_Shutdown_Scheduler\time.ezi")
@@ -175,7 +175,7 @@ Public Class Form1
                         ' The scheduled action is cancelled by deleting time.ezi. Nothing else
                         ' holds the schedule.
                         My.Computer.FileSystem.DeleteFile(path + "\ES_Shutdown_Scheduler\time.ezi", FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
-                        CloseThisToolToolStripMenuItem.Text = "No Proccess"
+                        CancelToolStripMenuItem.Text = "No Proccess"
                         MessageBox.Show("Abort acknowledged - " + protype + " cancelled!", "Abort Acknowledged", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         protype = "N/A"
                         protime = "N/A"
@@ -202,9 +202,9 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' This item is captioned "Exit". End skips FormClosing, so the icon is hidden here first.
+    ''' End skips FormClosing, so the icon is hidden here first.
     ''' </summary>
-    Private Sub CancelCurrentToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelCurrentToolStripMenuItem.Click
+    Private Sub ExitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitToolStripMenuItem.Click
         NotifyIcon1.Visible = False
         End
     End Sub
@@ -314,9 +314,9 @@ Public Class Form1
         End Try
 
         If protype = "N/A" Then
-            CloseThisToolToolStripMenuItem.Text = "No Proccess"
+            CancelToolStripMenuItem.Text = "No Proccess"
         Else
-            CloseThisToolToolStripMenuItem.Text = "Cancel " + protype
+            CancelToolStripMenuItem.Text = "Cancel " + protype
         End If
     End Sub
 

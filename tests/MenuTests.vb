@@ -5,7 +5,7 @@ Public Class MenuTests
     Public Sub Cancel_AsksThenDeletesTheSchedule()
         Schedule("r", "p", 22, 30)
         Dim f = LoadForm1()
-        Dim cancel As Action = Sub() f.CloseThisToolToolStripMenuItem.PerformClick()
+        Dim cancel As Action = Sub() f.CancelToolStripMenuItem.PerformClick()
 
         Assert.Equal({"Are you sure you wish to abort the current Restart proccess at 10:30 PM?"}, Answer(cancel, DialogResult.No))
         Assert.True(IO.File.Exists(File("time.ezi")))

@@ -4,7 +4,7 @@ Public Class StatusTests
     Shared Sub AssertStatus(f As status.Form1, type As String, time As String, permanent As String, caption As String)
         Assert.Equal("Current Process", f.NotifyIcon1.BalloonTipTitle)
         Assert.Equal("Type: " + type + vbNewLine + "Time: " + time + vbNewLine + "Permanent: " + permanent + vbNewLine + "[Unregistered]", f.NotifyIcon1.BalloonTipText)
-        Assert.Equal(caption, f.CloseThisToolToolStripMenuItem.Text)
+        Assert.Equal(caption, f.CancelToolStripMenuItem.Text)
     End Sub
 
     <Theory>
@@ -48,7 +48,7 @@ Public Class StatusTests
 
         Schedule("h", "n", target \ 60, target Mod 60)
         Tick(f)
-        Answer(Sub() f.CloseThisToolToolStripMenuItem.PerformClick(), DialogResult.Yes)
+        Answer(Sub() f.CancelToolStripMenuItem.PerformClick(), DialogResult.Yes)
         Schedule("h", "n", target \ 60, target Mod 60)
         Tick(f)
         Assert.Equal("Process Scheduled Soon", f.NotifyIcon1.BalloonTipTitle)
@@ -61,11 +61,11 @@ Public Class StatusTests
         Dim boxes = Answer(Sub() f = LoadForm1())
         Assert.Equal({"Exception Handled - Please contact me to fix this problem"}, boxes)
         Assert.Contains(vbNewLine + "Status (1) - System.ArgumentOutOfRangeException", IO.File.ReadAllText(ErrorLog))
-        Assert.Equal("Cancel Shutdown", f.CloseThisToolToolStripMenuItem.Text)
+        Assert.Equal("Cancel Shutdown", f.CancelToolStripMenuItem.Text)
 
         boxes = Answer(Sub() Tick(f))
         Assert.Single(boxes)
         Assert.Contains(vbNewLine + "Status (3) - System.ArgumentOutOfRangeException", IO.File.ReadAllText(ErrorLog))
-        Assert.Equal("Cancel Shutdown", f.CloseThisToolToolStripMenuItem.Text)
+        Assert.Equal("Cancel Shutdown", f.CancelToolStripMenuItem.Text)
     End Sub
 End Class
