@@ -16,13 +16,13 @@ Public Class Form1
     ''' status text may be written. It runs 1 to 5, then resets, so the warning stays about five
     ''' ticks (about 30 s at 6000 ms).
     ''' </summary>
-    Dim btttimer As Byte = 0
+    Dim warningTicks As Byte = 0
     Dim registered As Boolean = False
     ''' <summary>
     ''' Set once the warning balloon has been shown, so the same match does not pop it again every
-    ''' tick. It is cleared when btttimer wraps or the schedule is cancelled.
+    ''' tick. It is cleared when warningTicks wraps or the schedule is cancelled.
     ''' </summary>
-    Dim done As Boolean = False
+    Dim warningShown As Boolean = False
 
     ''' <summary>
     ''' Returns True only if a same-named process started earlier than this one. The newest copy
@@ -182,8 +182,8 @@ Public Class Form1
                         perm = "N/A"
                         ' Resets the warning counter and flag so the next tick writes the normal
                         ' status text again and a later schedule is warned of.
-                        btttimer = 0
-                        done = False
+                        warningTicks = 0
+                        warningShown = False
                         NotifyIcon1.BalloonTipTitle = "Current Process"
                         If registered = True Then
                             NotifyIcon1.BalloonTipText = "Type: " + protype + vbNewLine + "Time: " + protime + vbNewLine + "Permanent: " + perm
@@ -237,23 +237,23 @@ Public Class Form1
                     perm = "No"
                 End If
                 If lblalerts.Text = "true" Then
-                    Dim gg As Integer
+                    Dim warningMinute As Integer
                     ' Target is two minutes before the scheduled minute, wrapping past midnight.
                     ' 600 (10:00) gives 598 (9:58), 0 gives 1438 (23:58), and 1 gives 1439.
                     Select Case CInt(ListBox2.Items(0))
                         Case 0
-                            gg = 1438
+                            warningMinute = 1438
                         Case 1
-                            gg = 1439
+                            warningMinute = 1439
                         Case Else
-                            gg = CInt(ListBox2.Items(0)) - 2
+                            warningMinute = CInt(ListBox2.Items(0)) - 2
                     End Select
                     ' Compared to the current minute of the day. A 6 s tick lands inside each
                     ' minute several times, so the match is not missed.
-                    If gg = (DateTime.Now.Hour * 60) + DateTime.Now.Minute Then
-                        If done = False Then
+                    If warningMinute = (DateTime.Now.Hour * 60) + DateTime.Now.Minute Then
+                        If warningShown = False Then
 
-                            btttimer = 1
+                            warningTicks = 1
                             NotifyIcon1.BalloonTipTitle = "Process Scheduled Soon"
                             If registered = True Then
                                 NotifyIcon1.BalloonTipText = "A " + protype + " is scheduled within 2 minutes"
@@ -261,7 +261,7 @@ Public Class Form1
                                 NotifyIcon1.BalloonTipText = "A " + protype + " is scheduled within 2 minutes" + vbNewLine + "[Unregistered]"
                             End If
                             NotifyIcon1.ShowBalloonTip(30)
-                            done = True
+                            warningShown = True
                         End If
                     End If
                 End If
@@ -292,20 +292,20 @@ Public Class Form1
                 perm = "N/A"
 
             End If
-            ' While btttimer is nonzero the warning text is left in place. Only the counter
+            ' While warningTicks is nonzero the warning text is left in place. Only the counter
             ' advances.
-            If btttimer = 0 Then
+            If warningTicks = 0 Then
                 NotifyIcon1.BalloonTipTitle = "Current Process"
                 If registered = True Then
                     NotifyIcon1.BalloonTipText = "Type: " + protype + vbNewLine + "Time: " + protime + vbNewLine + "Permanent: " + perm
                 Else
                     NotifyIcon1.BalloonTipText = "Type: " + protype + vbNewLine + "Time: " + protime + vbNewLine + "Permanent: " + perm + vbNewLine + "[Unregistered]"
                 End If
-            ElseIf btttimer = 5 Then
-                done = False
-                btttimer = 0
+            ElseIf warningTicks = 5 Then
+                warningShown = False
+                warningTicks = 0
             Else
-                btttimer = btttimer + 1
+                warningTicks = warningTicks + 1
             End If
 
         Catch ex As Exception
