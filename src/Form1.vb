@@ -80,8 +80,7 @@ Public Class Form1
         End If
         Me.Hide()
         ' If startup.ezi exists, this companion exits at once without showing an icon.
-        Dim startupr As Boolean = My.Computer.FileSystem.FileExists(path + "/ES_Shutdown_Scheduler/startup.ezi")
-        If startupr = True Then
+        If My.Computer.FileSystem.FileExists(path + "/ES_Shutdown_Scheduler/startup.ezi") Then
             End
         Else
             NotifyIcon1.Visible = True
@@ -89,12 +88,10 @@ Public Class Form1
         Try
             ' The alerts setting is kept in lblalerts.Text as "true" or "false". Timer1_Tick reads
             ' it there.
-            Dim startupp As Boolean = My.Computer.FileSystem.FileExists(path + "/ES_Shutdown_Scheduler/alerts.ezi")
-            If startupp = True Then
+            If My.Computer.FileSystem.FileExists(path + "/ES_Shutdown_Scheduler/alerts.ezi") Then
                 lblalerts.Text = "true"
             End If
-            Dim pt As Boolean = My.Computer.FileSystem.FileExists(path + "\ES_Shutdown_Scheduler\time.ezi")
-            If pt = True Then
+            If My.Computer.FileSystem.FileExists(path + "\ES_Shutdown_Scheduler\time.ezi") Then
                 Dim sr As System.IO.StreamReader = System.IO.File.OpenText(path + "\ES_Shutdown_Scheduler\time.ezi")
 
                 Do While sr.Peek() <> -1
@@ -116,7 +113,6 @@ Public Class Form1
                     perm = "No"
                 End If
                 '------------------------------------------------------------
-                Dim protimel As String = ""
                 Dim am As String = ""
                 ' Hours 12-23 are PM, hours 0 and 13-23 move by 12, and minutes under 10 get a
                 ' leading zero. For example, hour 14 and minute 5 become "2:05 PM".
@@ -170,8 +166,7 @@ Public Class Form1
             If CancelToolStripMenuItem.Text <> "No Proccess" Then
                 DialogResult = MessageBox.Show("Are you sure you wish to abort the current " + protype + " proccess at " + protime + "?", "Confirm Cancellation", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
                 If DialogResult = System.Windows.Forms.DialogResult.Yes Then
-                    Dim pt As Boolean = My.Computer.FileSystem.FileExists(path + "\ES_Shutdown_Scheduler\time.ezi")
-                    If pt = True Then
+                    If My.Computer.FileSystem.FileExists(path + "\ES_Shutdown_Scheduler\time.ezi") Then
                         ' The scheduled action is cancelled by deleting time.ezi. Nothing else
                         ' holds the schedule.
                         My.Computer.FileSystem.DeleteFile(path + "\ES_Shutdown_Scheduler\time.ezi", FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
@@ -214,8 +209,7 @@ Public Class Form1
         ListBox2.Items.Clear()
 
         Try
-            Dim pt As Boolean = My.Computer.FileSystem.FileExists(path + "\ES_Shutdown_Scheduler\time.ezi")
-            If pt = True Then
+            If My.Computer.FileSystem.FileExists(path + "\ES_Shutdown_Scheduler\time.ezi") Then
                 Dim sr As System.IO.StreamReader = System.IO.File.OpenText(path + "\ES_Shutdown_Scheduler\time.ezi")
 
                 Do While sr.Peek() <> -1
@@ -266,7 +260,6 @@ Public Class Form1
                     End If
                 End If
                 '------------------------------------------------------------
-                Dim protimel As String = ""
                 Dim am As String = ""
                 If Val(ListBox2.Items(3)) < 12 Then
                     am = "AM"
@@ -286,7 +279,7 @@ Public Class Form1
                     End If
                 End If
 
-            ElseIf pt = False Then
+            Else
                 protype = "N/A"
                 protime = "N/A"
                 perm = "N/A"
